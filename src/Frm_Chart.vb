@@ -69,6 +69,8 @@ Public Class Frm_Chart
 
     Private Sub Me_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         ' Closing this form ends the whole application, including any other open form.
+        If AllowFormCloseToEnd Then Exit Sub
+        AllowFormCloseToEnd = True
         Application.Exit()
     End Sub
     ''' <summary>
