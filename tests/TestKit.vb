@@ -3,6 +3,7 @@
 ''' for a test, and a timer that closes the message boxes an action opens.
 ''' </summary>
 Public MustInherit Class TestKit
+    Implements IDisposable
     Protected ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath, IO.Path.GetRandomFileName)
 
     Protected Sub New()
@@ -10,6 +11,10 @@ Public MustInherit Class TestKit
         AllowFormCloseToEnd = False
         Global.SensorDataProcessor.My.MyProject.Forms.Frm_Tools = Nothing
         Global.SensorDataProcessor.My.MyProject.Forms.Frm_Chart = Nothing
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        IO.Directory.Delete(Folder, True)
     End Sub
 
     Protected ReadOnly Property Chart As Frm_Chart
