@@ -30,9 +30,6 @@ End Enum
 Public Class NaturalComparer
     Implements IComparer(Of String)
 
-    Public Sub New()
-    End Sub
-
     Public Function Compare(x As String, y As String) As Integer Implements IComparer(Of String).Compare
         Dim ix As Integer = 0
         Dim iy As Integer = 0

@@ -12,13 +12,13 @@ Public Class ReoGridControl
     Private ReadOnly Fonts As New Dictionary(Of String, Font)
 
     Public ReadOnly Property Worksheets As New List(Of Worksheet)
-    Public Property [Readonly] As Boolean = False
+    Public Property [Readonly] As Boolean
     Public Property Script As Object
     Public Property SheetTabContextMenuStrip As ContextMenuStrip
-    Public Property SheetTabNewButtonVisible As Boolean = True
-    Public Property SheetTabVisible As Boolean = True
-    Public Property SheetTabWidth As Integer = 400
-    Public Property ShowScrollEndSpacing As Boolean = True
+    Public Property SheetTabNewButtonVisible As Boolean
+    Public Property SheetTabVisible As Boolean
+    Public Property SheetTabWidth As Integer
+    Public Property ShowScrollEndSpacing As Boolean
     Public Property ColumnHeaderContextMenuStrip As ContextMenuStrip
     Public Property LeadHeaderContextMenuStrip As ContextMenuStrip
     Public Property RowHeaderContextMenuStrip As ContextMenuStrip
@@ -114,11 +114,11 @@ Public Class Worksheet
     Private ReadOnly Owner As ReoGridControl
     Private ReadOnly CellTable As New Dictionary(Of (Integer, Integer), Cell)
     Private _RowCount As Integer = 200
-    Private IsUIUpdatesSuspended As Boolean = False
+    Private IsUIUpdatesSuspended As Boolean
 
     Public ReadOnly Property ColumnHeaders As New List(Of ColumnHeader)
     Public Property RowHeaderWidth As Integer = 40
-    Public Property SelectionRange As New RangePosition(0, 0, 1, 1)
+    Public Property SelectionRange As RangePosition
 
     Friend Sub New(Owner As ReoGridControl)
         ColumnCount = 100
@@ -224,10 +224,10 @@ Public Class ColumnHeader
 End Class
 
 Public Class RangeStyle
-    Public Property Bold As Boolean = False
+    Public Property Bold As Boolean
     ''' <summary>0 keeps the grid's own font size.</summary>
-    Public Property FontSize As Single = 0
-    Public Property HorizontalAlign As ReoGridHorAlign = ReoGridHorAlign.Left
+    Public Property FontSize As Single
+    Public Property HorizontalAlign As ReoGridHorAlign
 End Class
 
 Public Enum ReoGridHorAlign

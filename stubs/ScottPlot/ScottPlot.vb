@@ -222,7 +222,7 @@ Public Class Plot
 End Class
 
 Public Class Axis
-    Friend IsDateTime As Boolean = False
+    Friend IsDateTime As Boolean
 
     ''' <summary>With enable, the labels of this axis show its values (OADate days) as dates.</summary>
     Public Sub DateTimeFormat(enable As Boolean)
@@ -259,12 +259,12 @@ Namespace Control
     End Enum
 
     Public Class Configuration
-        Public Property Quality As QualityMode = QualityMode.Low
-        Public Property DoubleClickBenchmark As Boolean = True
+        Public Property Quality As QualityMode
+        Public Property DoubleClickBenchmark As Boolean
         ''' <summary>Whether a right-drag zooms.</summary>
         Public Property Zoom As Boolean = True
-        Public Property ScrollWheelZoom As Boolean = True
-        Public Property MiddleClickDragZoom As Boolean = True
+        Public Property ScrollWheelZoom As Boolean
+        Public Property MiddleClickDragZoom As Boolean
     End Class
 End Namespace
 
@@ -350,9 +350,9 @@ Namespace Plottable
         Private ReadOnly X As Double, Y As Double
         Public Property FontName As String = "Microsoft Sans Serif"
         Public Property FontSize As Single = 12
-        Public Property FontBold As Boolean = False
+        Public Property FontBold As Boolean
         Public Property BackgroundColor As Color = Color.White
-        Public Property BackgroundFill As Boolean = False
+        Public Property BackgroundFill As Boolean
         Public Property Color As Color = Color.Black
 
         Friend Sub New(label As String, x As Double, y As Double)
