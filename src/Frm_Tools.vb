@@ -103,7 +103,7 @@ Public Class Frm_Tools
         Cmd_ExportDataNow.Enabled = False
         ExportDataNow()
 
-        AddAllToComputeStats()
+        If MyFileLocal.FolderExists(Text_TargetExportDataSaveFolder.Text) Then AddAllToComputeStats()
 
         MsgBox("Export completed!", , "Export")
         Cmd_ExportDataNow.Enabled = True

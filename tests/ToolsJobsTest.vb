@@ -20,8 +20,10 @@ Public Class ToolsJobsTest
         Assert.Equal({"A Deviation-PeakValue Warning : Chart data is empty", "B Deviation-PeakValue Warning : Chart data is empty"},
                      Tools.ListView_ExportDataErrors.Items.Cast(Of ListViewItem).Select(Function(i) String.Join(" ", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))))
         Assert.Equal(Files, Tools.FileDDBox_DailyStats.Get_FullPathFileNames.OrderBy(Function(f) f))
+        Tools.TabControl_Tools.SelectedTab = Tools.Tab_ExportData
         Tools.Text_TargetExportDataSaveFolder.Text = IO.Path.Combine(Folder, "missing")
-        Assert.Equal({"Error"}, Closing_Boxes(AddressOf Tools.ExportDataNow))
+        Assert.Equal({"Error", "Export"}, Closing_Boxes(Sub() Tools.Cmd_ExportDataNow.PerformClick()))
+        Assert.Equal(Files, Tools.FileDDBox_DailyStats.Get_FullPathFileNames.OrderBy(Function(f) f))
     End Sub
 
     <Fact>
