@@ -1150,7 +1150,7 @@ ByVal BeginDate As Date, ByVal EndDate As Date) As List(Of DailyMonthlyStatsForm
             BeginDate = Now
             EndDate = #1/1/1900#
             Dim temp_DailyStats_InTable = Compute_DailyStats_InTable(BeginDate, EndDate)
-            ComputeStats_OutTable = Compute_DailyStatsAveraged_InTable(temp_DailyStats_InTable, TimeWindowAveragingDays, IsAnalyzeEveryDay, BeginDate, EndDate)
+            ComputeStats_OutTable = If(temp_DailyStats_InTable Is Nothing, Nothing, Compute_DailyStatsAveraged_InTable(temp_DailyStats_InTable, TimeWindowAveragingDays, IsAnalyzeEveryDay, BeginDate, EndDate))
         Else
             ' The unaveraged path does not use the date range, so the slot variables only receive
             ' it.
@@ -1381,7 +1381,11 @@ ByVal BeginDate As Date, ByVal EndDate As Date) As List(Of DailyMonthlyStatsForm
                         OutTable_WorkSheet.Item(OutTable_WorkSheet.RowCount - 1, 1) = "NA"
                         OutTable_WorkSheet.Item(OutTable_WorkSheet.RowCount - 1, 2) = "NA"
                     Else
-
+                        If tempLoc1 = 0 Then
+                            MsgBox("Computing has been aborted" & vbCrLf & vbCrLf & "Wrong file: " & SourceFilesFullFileName(k), MsgBoxStyle.Critical, "Error")
+                            ToolStrip_Status.Text = "Computing has been aborted"
+                            Exit Sub
+                        End If
                         OutTable_WorkSheet.Item(OutTable_WorkSheet.RowCount - 1, 1) = Strings.Left(SourceFullFileName, tempLoc1 - 1)
                         OutTable_WorkSheet.Item(OutTable_WorkSheet.RowCount - 1, 2) = Mid(SourceFullFileName, tempLoc1 + 1, tempLoc2 - tempLoc1 - 1)
                     End If

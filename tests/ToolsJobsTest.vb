@@ -80,9 +80,12 @@ Public Class ToolsJobsTest
         Assert.Equal("02", Sheet(2, 4))
         Assert.Null(Sheet(3, 0))
         Assert.Equal("Q_Raw.txt", Sheet(4, 0))
-        ' A file whose name has no underscore aborts the computation.
+        ' A file whose name has no underscore aborts the computation, in either mode.
         Tools.FileDDBox_DailyStats.Add({Write_File("Q.txt", {"2025-02-01 00:00:00" & vbTab & "1"})})
+        Assert.Equal({"Error"}, Closing_Boxes(Sub() Tools.Cmd_ComputeNowDailyStats.PerformClick()))
+        Assert.Equal("Computing has been aborted", Tools.ToolStrip_Status.Text)
         Tools.Radio_ComputeStat_Daily.Checked = True
+        Tools.Check_TimeWindowAveraging.Checked = True
         Assert.Equal({"Error"}, Closing_Boxes(Sub() Tools.Cmd_ComputeNowDailyStats.PerformClick()))
         Assert.Equal(1, Sheet.RowCount)
     End Sub
