@@ -50,11 +50,11 @@ Public Class TextLib
                   Sub(ith)
                       ' Each unit takes its own contiguous row range and writes only those matrix
                       ' slots. Example: 20000 rows and ParallelCount 4 give unit 1 rows 0 to 5000,
-                      ' unit 2 rows 5001 to 10000 and unit 4 rows 15001 to 19999. The Double
-                      ' bounds are rounded when passed as Integer.
-                      Dim ijBegin = ((Matrix2D.Length) / ParallelCount) * (ith - 1) + 1
+                      ' unit 2 rows 5001 to 10000 and unit 4 rows 15001 to 19999. Whole-number
+                      ' bounds make each unit start right after the previous one ends.
+                      Dim ijBegin = (Matrix2D.Length * (ith - 1)) \ ParallelCount + 1
                       If ith = 1 Then ijBegin = 0
-                      Dim ijEnd = Math.Min(((Matrix2D.Length) / ParallelCount) * ith, Matrix2D.Length - 1)
+                      Dim ijEnd = Math.Min((Matrix2D.Length * ith) \ ParallelCount, Matrix2D.Length - 1)
                       Call Get_String2DAarry_From_LongString_Parallel_Unit(aryRecoreCount, aryRows, Matrix2D, DelimitChar, ith, ijBegin, ijEnd, 10, IsShowProgressWindow)
                   End Sub)
         End If

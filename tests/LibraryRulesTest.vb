@@ -31,6 +31,13 @@ Public Class LibraryRulesTest
     End Sub
 
     <Fact>
+    Public Sub LongTextSplitInParallel_KeepsEveryRowInOrder()
+        ParallelCount = 4
+        Dim Text As String = String.Concat(Enumerable.Range(0, 10000).Select(Function(i) i & vbTab & "x" & vbLf))
+        Assert.Equal(Enumerable.Range(0, 10000).Select(Function(i) i.ToString), MyText.Get_String2DAarry_From_LongString_Parallel(Text, vbTab, False).Select(Function(r) r(0)))
+    End Sub
+
+    <Fact>
     Public Sub ReadFromExcelSheet_EndsAtTwoEmptyRows_AndTrimsTheCells()
         Dim Sheet = New unvell.ReoGrid.ReoGridControl().Worksheets(0)
         Sheet.RowCount = 8
