@@ -36,7 +36,7 @@ Public MustInherit Class TestKit
         Return FileName
     End Function
 
-    ''' <summary>Hourly rows "time,name,value" from 2025-02-01 00:00 for each name: a daily wave around Offset.</summary>
+    ''' <summary>Hourly rows "time,name,value" from 2025-02-01 00:00 for each name: a daily wave around 10, 20, ... by name.</summary>
     Protected Shared Function Hourly_Rows(Hours As Integer, ParamArray Names() As String) As List(Of String)
         Dim Rows As New List(Of String)
         For h = 0 To Hours - 1
