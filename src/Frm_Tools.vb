@@ -1157,8 +1157,9 @@ ByVal BeginDate As Date, ByVal EndDate As Date) As List(Of DailyMonthlyStatsForm
             ComputeStats_OutTable = Compute_DailyStats_InTable(BeginDateSlot, EndDateSlot)
         End If
 
-        ' Nothing means a file aborted the run; the sheet then keeps only its header.
-        If ComputeStats_OutTable Is Nothing Then Exit Sub
+        ' Nothing means a file aborted the run; the sheet then keeps only its header, and the table
+        ' is left empty so that Save as and the next compute find a list.
+        If ComputeStats_OutTable Is Nothing Then ComputeStats_OutTable = New List(Of DailyMonthlyStatsFormat) : Exit Sub
 
         ' In the unaveraged table, the last row is always the separator after the final file, and
         ' Count - 2 stops before it. With no valid file only the header exists, Count - 2 is -1,

@@ -88,6 +88,13 @@ Public Class ToolsJobsTest
         Tools.Check_TimeWindowAveraging.Checked = True
         Assert.Equal({"Error"}, Closing_Boxes(Sub() Tools.Cmd_ComputeNowDailyStats.PerformClick()))
         Assert.Equal(1, Sheet.RowCount)
+        ' After a Daily abort, Save as says nothing is computed, and with the bad file deleted Compute runs again.
+        Assert.Equal({"Save error"}, Closing_Boxes(Sub() Tools.Cmd_Save_Stat_TXTzip.PerformClick()))
+        CType(Tools.FileDDBox_DailyStats.Controls(0), ListBox).SetSelected(2, True)
+        Tools.Cmd_DeleteDailyStats.PerformClick()
+        Tools.Check_TimeWindowAveraging.Checked = False
+        Assert.Equal({"Compute stats"}, Closing_Boxes(Sub() Tools.Cmd_ComputeNowDailyStats.PerformClick()))
+        Assert.Equal("Q_Raw.txt", Sheet(6, 0))
     End Sub
 
     <Fact>
