@@ -58,7 +58,7 @@ Module MyBas
             gr.DrawImage(SourceBitmap, New Rectangle(Nothing, SourceBitmap.Size), New Rectangle(Nothing, SourceBitmap.Size), GraphicsUnit.Pixel)
         End Using
         ' The source bitmap is left unchanged, and the caller owns the returned bitmap.
-        Return bmpNew.Clone
+        Return bmpNew
     End Function
 
     ''' <summary> Show Color List Item in a ComboBox or a ListView </summary>
@@ -89,8 +89,10 @@ Module MyBas
             ' The unselected path requires every item to be a ListItem, because this assignment
             ' casts it.
             oItem = sender.Items(e.Index)
-            e.Graphics.FillRectangle(New SolidBrush(oItem.BackColor), e.Bounds)
-            e.Graphics.DrawString(sender.Items(e.Index).ToString(), e.Font, New SolidBrush(oItem.ForeColor), New PointF(e.Bounds.X, e.Bounds.Y))
+            Using BackBrush As New SolidBrush(oItem.BackColor), ForeBrush As New SolidBrush(oItem.ForeColor)
+                e.Graphics.FillRectangle(BackBrush, e.Bounds)
+                e.Graphics.DrawString(sender.Items(e.Index).ToString(), e.Font, ForeBrush, New PointF(e.Bounds.X, e.Bounds.Y))
+            End Using
         End If
     End Sub
 
