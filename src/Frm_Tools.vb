@@ -103,9 +103,10 @@ Public Class Frm_Tools
         Cmd_ExportDataNow.Enabled = False
         ExportDataNow()
 
-        If MyFileLocal.FolderExists(Text_TargetExportDataSaveFolder.Text) Then AddAllToComputeStats()
-
-        MsgBox("Export completed!", , "Export")
+        If MyFileLocal.FolderExists(Text_TargetExportDataSaveFolder.Text) Then
+            AddAllToComputeStats()
+            MsgBox("Export completed!", , "Export")
+        End If
         Cmd_ExportDataNow.Enabled = True
     End Sub
     ''' <summary>
@@ -1359,7 +1360,8 @@ ByVal BeginDate As Date, ByVal EndDate As Date) As List(Of DailyMonthlyStatsForm
                         MsgBox("Computing has been aborted" & vbCrLf & vbCrLf & "Wrong file: " & SourceFilesFullFileName(k), MsgBoxStyle.Critical, "Error")
                         ToolStrip_Status.Text = "Computing has been aborted"
                         ' A row that is not two columns ends the whole run; rows already written
-                        ' stay in the grid.
+                        ' stay in the grid, which shows them again.
+                        .ResumeUIUpdates()
                         Exit Sub
                     End If
                     If i Mod 1000 = 0 Then Application.DoEvents()
@@ -1385,6 +1387,7 @@ ByVal BeginDate As Date, ByVal EndDate As Date) As List(Of DailyMonthlyStatsForm
                         If tempLoc1 = 0 Then
                             MsgBox("Computing has been aborted" & vbCrLf & vbCrLf & "Wrong file: " & SourceFilesFullFileName(k), MsgBoxStyle.Critical, "Error")
                             ToolStrip_Status.Text = "Computing has been aborted"
+                            .ResumeUIUpdates()
                             Exit Sub
                         End If
                         OutTable_WorkSheet.Item(OutTable_WorkSheet.RowCount - 1, 1) = Strings.Left(SourceFullFileName, tempLoc1 - 1)

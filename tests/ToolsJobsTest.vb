@@ -22,7 +22,7 @@ Public Class ToolsJobsTest
         Assert.Equal(Files, Tools.FileDDBox_DailyStats.Get_FullPathFileNames.OrderBy(Function(f) f))
         Tools.TabControl_Tools.SelectedTab = Tools.Tab_ExportData
         Tools.Text_TargetExportDataSaveFolder.Text = IO.Path.Combine(Folder, "missing")
-        Assert.Equal({"Error", "Export"}, Closing_Boxes(Sub() Tools.Cmd_ExportDataNow.PerformClick()))
+        Assert.Equal({"Error"}, Closing_Boxes(Sub() Tools.Cmd_ExportDataNow.PerformClick()))
         Assert.Equal(Files, Tools.FileDDBox_DailyStats.Get_FullPathFileNames.OrderBy(Function(f) f))
     End Sub
 
@@ -84,6 +84,7 @@ Public Class ToolsJobsTest
         Tools.FileDDBox_DailyStats.Add({Write_File("Q.txt", {"2025-02-01 00:00:00" & vbTab & "1"})})
         Assert.Equal({"Error"}, Closing_Boxes(Sub() Tools.Cmd_ComputeNowDailyStats.PerformClick()))
         Assert.Equal("Computing has been aborted", Tools.ToolStrip_Status.Text)
+        Assert.False(Private_Field(Sheet, "IsUIUpdatesSuspended"), "the grid shows the rows written before the abort")
         Tools.Radio_ComputeStat_Daily.Checked = True
         Tools.Check_TimeWindowAveraging.Checked = True
         Assert.Equal({"Error"}, Closing_Boxes(Sub() Tools.Cmd_ComputeNowDailyStats.PerformClick()))
@@ -95,6 +96,12 @@ Public Class ToolsJobsTest
         Tools.Check_TimeWindowAveraging.Checked = False
         Assert.Equal({"Compute stats"}, Closing_Boxes(Sub() Tools.Cmd_ComputeNowDailyStats.PerformClick()))
         Assert.Equal("Q_Raw.txt", Sheet(6, 0))
+        ' In Monthly mode, a row that is not two columns aborts as well, and the grid shows the rows written before.
+        Tools.FileDDBox_DailyStats.Add({Write_File("R_Raw.txt", {"2025-02-01 00:00:00" & vbTab & "1", "2025-02-01 01:00:00" & vbTab & "1" & vbTab & "2"})})
+        Tools.Radio_ComputeStat_Monthly.Checked = True
+        Assert.Equal({"Error"}, Closing_Boxes(Sub() Tools.Cmd_ComputeNowDailyStats.PerformClick()))
+        Assert.Equal("Q_Raw.txt", Sheet(4, 0))
+        Assert.False(Private_Field(Sheet, "IsUIUpdatesSuspended"))
     End Sub
 
     <Fact>
