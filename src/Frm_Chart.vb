@@ -258,8 +258,6 @@ Public Class Frm_Chart
         Dim MyPeakHighest As List(Of ChartData) = Find_DailyPeaks_Highest(Chart_Deviation_Filtered, MinimumNumDayForPeakSearch)
         Dim MyPeakLowest As List(Of ChartData) = Find_DailyPeaks_Lowest(Chart_Deviation_Filtered, MinimumNumDayForPeakSearch)
         Remove_DuplicateHighestLowestPeaks(MyPeakHighest, MyPeakLowest, Chart_Deviation_PeakValue, Chart_Deviation_TroughValue, 10)
-        Chart_Deviation_PeakValue = Copy_ListChartData(MyPeakHighest)
-        Chart_Deviation_TroughValue = Copy_ListChartData(MyPeakLowest)
 
         '======= Get time (hr) of the peaks and the troughs =====
         Chart_Deviation_TroughTimeHr = Get_PeakOrTroughTimeHr(Chart_Deviation_TroughValue)
@@ -830,12 +828,15 @@ Public Class Frm_Chart
         Next
     End Sub
     ''' <summary>
-    ''' Each deviation is raw minus centre curve, paired by position in the two lists, not by time.
-    ''' The date comes from the raw list, and items past the end of the shorter list are ignored. If
-    ''' either list is empty, an empty list is returned.
+    ''' Each deviation is raw minus centre curve at the same time. Raw points whose time has no
+    ''' centre value, such as those the centre's median filter dropped, are left out first, so the
+    ''' two lists then pair by position. The date comes from the raw list. If either list is empty,
+    ''' an empty list is returned.
     ''' </summary>
-    Public Function Get_ListChartData_Deviation(ByRef Source_ListChartRawData As List(Of ChartData), ByVal Source_ListChartMedianFilterData As List(Of ChartData), ByVal IsCutOff As Boolean, ByVal CutOffValue As Integer) As List(Of ChartData)
+    Public Function Get_ListChartData_Deviation(ByVal Source_ListChartRawData As List(Of ChartData), ByVal Source_ListChartMedianFilterData As List(Of ChartData), ByVal IsCutOff As Boolean, ByVal CutOffValue As Integer) As List(Of ChartData)
         Dim Returned_ListChartData As New List(Of ChartData)
+        Dim CentreTimes As New HashSet(Of DateTime)(Source_ListChartMedianFilterData.Select(Function(p) p.DatePoint))
+        Source_ListChartRawData = Source_ListChartRawData.Where(Function(p) CentreTimes.Contains(p.DatePoint)).ToList
         If Source_ListChartRawData.Count = 0 OrElse Source_ListChartMedianFilterData.Count = 0 Then Return Returned_ListChartData
 
         '=========== Compute the minimum cut off index ======
@@ -1460,6 +1461,7 @@ Public Class Frm_Chart
         '======== Remove duplicates from the list of highest and lowest peaks. Algorithm:
         '=== If the date difference between two adjacent highest peaks is within the user-specified minimum date interval, keep the higher peak and removed the lower peak if both are peaks or keep both the higher peak and lower peak if higher is peak and lower is a trough
         '=== If the date difference between two adjacent lowest peaks is within the user-specified minimum date interval,  keep the lower trough and removed the higher trough if both are troughs or keep both the low trough and high trough if lower is a trough and upper is a peak
+        If Source_HighestPeaks.Count = 1 Then New_HighestPeaks.Add(Source_HighestPeaks(0))
         For i = 0 To Source_HighestPeaks.Count - 2
             If IsDuplicatePeaks(Source_HighestPeaks(i).DatePoint, Source_HighestPeaks(i + 1).DatePoint, Source_LowestPeaks, MinimumPeakIntervalHour) Then 'Peaks are duplicated if two peaks do not separate a trough
                 If Source_HighestPeaks(i).DataValue > Source_HighestPeaks(i + 1).DataValue Then    'Found a higher peak
@@ -1467,21 +1469,24 @@ Public Class Frm_Chart
                     ' Changing the loop counter inside a VB For loop takes effect, so together
                     ' with Next this skips the peak just compared.
                     i += 1  'Go to the next one
-                Else                                        'Higher peak is the next one
-                    New_HighestPeaks.Add(Source_HighestPeaks(i + 1))
+                    If i = Source_HighestPeaks.Count - 2 Then New_HighestPeaks.Add(Source_HighestPeaks(i + 1))
+                Else                                        'Higher peak is the next one, which the next comparison takes
+                    If i = Source_HighestPeaks.Count - 2 Then New_HighestPeaks.Add(Source_HighestPeaks(i + 1))
                 End If
             Else
                 New_HighestPeaks.Add(Source_HighestPeaks(i))
                 If i = Source_HighestPeaks.Count - 2 Then New_HighestPeaks.Add(Source_HighestPeaks(i + 1))
             End If
         Next
+        If Source_LowestPeaks.Count = 1 Then New_LowestPeaks.Add(Source_LowestPeaks(0))
         For i = 0 To Source_LowestPeaks.Count - 2
             If IsDuplicatePeaks(Source_LowestPeaks(i).DatePoint, Source_LowestPeaks(i + 1).DatePoint, Source_HighestPeaks, MinimumPeakIntervalHour) Then 'Peaks are duplicated if two peaks do not separate a trough
                 If Source_LowestPeaks(i).DataValue < Source_LowestPeaks(i + 1).DataValue Then    'Found a lower trough
                     New_LowestPeaks.Add(Source_LowestPeaks(i))
                     i += 1  'Go to the next one
-                Else                                        'Lower trough is the next one
-                    New_LowestPeaks.Add(Source_LowestPeaks(i + 1))
+                    If i = Source_LowestPeaks.Count - 2 Then New_LowestPeaks.Add(Source_LowestPeaks(i + 1))
+                Else                                        'Lower trough is the next one, which the next comparison takes
+                    If i = Source_LowestPeaks.Count - 2 Then New_LowestPeaks.Add(Source_LowestPeaks(i + 1))
                 End If
             Else
                 New_LowestPeaks.Add(Source_LowestPeaks(i))
@@ -1501,8 +1506,9 @@ Public Class Frm_Chart
         '                          peak      peak       peak
         'Two peaks are not duplicated if they are further apart than the user-specified interval or within the peak interval if there is another peak that separates the peaks
         '                          peak                              peak                              peak
+        If Math.Abs(DateAndTime.DateDiff(DateInterval.Hour, PeakDate1, PeakDate2, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)) >= MinimalPeakIntervalHour Then Return False
         For i = 0 To OtherPeaks.Count - 1
-            If (PeakDate1 < OtherPeaks(i).DatePoint AndAlso OtherPeaks(i).DatePoint < PeakDate2) OrElse Math.Abs(DateAndTime.DateDiff(DateInterval.Hour, PeakDate1, PeakDate2, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)) >= MinimalPeakIntervalHour Then Return False
+            If (PeakDate1 < OtherPeaks(i).DatePoint AndAlso OtherPeaks(i).DatePoint < PeakDate2) Then Return False
         Next
         Return True
     End Function

@@ -51,6 +51,17 @@ Public Class ChartJobsTest
         Chart.Radio_CenterCurve.Checked = True
         Assert.Equal("25", Chart.Text_CenterCurve_FilterSize.Text)
         Assert.Equal(Chart.Chart_CenterCurve.Count, Chart.Chart_CurrentData2.Count)
+        ' Unfiltered raw: peaks at 22:00 and at 01:00 the next day, with no trough between them, are one peak, the higher.
+        Dim Spikes As New Dictionary(Of Integer, Integer) From {{10, -5}, {22, 5}, {25, 6}, {36, -5}}
+        Open_Log(Enumerable.Range(0, 48).Select(Function(h) #2/1/2025#.AddHours(h).ToString("yyyy-MM-dd HH:mm:ss") & ",A," & If(Spikes.ContainsKey(h), Spikes(h), 0)))
+        Chart.Text_Raw_FilterSize.Text = "0"
+        Chart.Radio_Deviation.Checked = True
+        Assert.Equal({"2025-02-02 01:00:00"}, Chart.Chart_Deviation_PeakValue.Select(Function(p) p.DateString))
+        Assert.Equal({"2025-02-01 10:00:00", "2025-02-02 12:00:00"}, Chart.Chart_Deviation_TroughValue.Select(Function(p) p.DateString))
+        ' A lone early point has no centre value, and each other point is paired with the centre at its own time.
+        Open_Log({"2025-01-29 00:00:00,A,100"}.Concat(Hourly_Rows(48, "A")))
+        Assert.Equal(Chart.Chart_CenterCurve.Select(Function(c) c.DateString), Chart.Chart_Deviation.Select(Function(d) d.DateString))
+        Assert.Equal(10.0F - Chart.Chart_CenterCurve(0).DataValue, Chart.Chart_Deviation(0).DataValue)
     End Sub
 
     <Fact>
