@@ -1152,9 +1152,11 @@ Public Class Frm_Chart
             ' fields 0, 1 and 2 whatever the file layout was.
             DataTableList(DataTableList_Index).Add({DataTable(i)(DateTimeColumn), DataTable(i)(VariableColumn), DataTable(i)(ValueColumn)})   'Append the raw value of paramter with the matching date time 
             If i Mod ProgressStep = 0 Then  'Refresh the progress only at every progress step
-                ProgressDisplay = CInt(Progress_BeginPercent + (i / DataTable_MaxRowIndex) * (Progress_EndPercent - Progress_BeginPercent))
+                ProgressDisplay = CInt(Progress_BeginPercent + (i / Math.Max(1, DataTable_MaxRowIndex)) * (Progress_EndPercent - Progress_BeginPercent))
             End If
         Next
+        ' A file none of whose rows holds a time and a variable name gives no variable to draw.
+        If VariableName.Count = 0 Then Return "Invalid data file"
         ' Sorted stays off so each combo item keeps the position assigned below.
         Combo_Variables.Sorted = False
 

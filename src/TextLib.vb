@@ -59,9 +59,9 @@ Public Class TextLib
                   End Sub)
         End If
 
-        ' Drops the last element of the split, the piece after the final line feed. An empty text
-        ' gives an empty array.
-        ReDim Preserve Matrix2D(aryRows.Length - 2)
+        ' Drops the last element of the split when it is empty, the piece after a final line feed;
+        ' a last line with no line feed stays. An empty text gives an empty array.
+        If aryRows(aryRows.Length - 1) = "" Then ReDim Preserve Matrix2D(aryRows.Length - 2)
         Return Matrix2D
     End Function
 

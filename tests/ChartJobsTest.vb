@@ -11,6 +11,8 @@ Public Class ChartJobsTest
         Assert.Equal("P2", Chart.Combo_Variables.Text)
         Assert.Equal(Hourly_Rows(3, "P10", "P2", "P100").Where(Function(r) r.Contains(",P2,")).Select(Function(r) r.Split(","c)(2)), Chart.Chart_CurrentData1.Select(Function(d) d.DataString))
         Assert.Equal("[P2]", Private_Field(Chart, "ChartTitle"))
+        Assert.Equal("", Open_Log({"2025-02-01 00:00:00,A,1"}))
+        Assert.Equal({"1"}, Chart.Chart_CurrentData1.Select(Function(d) d.DataString))
     End Sub
 
     <Fact>
@@ -69,7 +71,7 @@ Public Class ChartJobsTest
         Open_Log({"2025-02-01 00:00:00,A,1", "2025-02-01 01:00:00,A,2"})
         Dim FileName As String = Chart.Text_LogFileName.Text
         Dim Stamp As Date = IO.File.GetLastWriteTime(FileName)
-        IO.File.WriteAllText(FileName, "2025-02-01 00:00:00,A,7" & vbLf & "2025-02-01 01:00:00,A,8" & vbLf)
+        IO.File.WriteAllText(FileName, "2025-02-01 00:00:00,A,7" & vbLf & "2025-02-01 01:00:00,A,8")
         IO.File.SetLastWriteTime(FileName, Stamp)
         Chart.Plot_Chart.Plot.SetAxisLimits(0, 1, 0, 1, 0, 0)
         Chart.Cmd_RefreshNow.PerformClick()

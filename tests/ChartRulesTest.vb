@@ -26,6 +26,9 @@ Public Class ChartRulesTest
         Assert.Equal("Invalid data file", Chart.Group_DataTable(60, 100, 15))
         Chart.Show()
         Assert.Equal({"Error"}, Closing_Boxes(Sub() Assert.Equal("Invalid data file", Open_Log({"2025-02-01 00:00:00;A;1"}))))
+        ' Three fields but no row with a whole time: no variable, so the file is invalid and the next one opens.
+        Assert.Equal({"Error"}, Closing_Boxes(Sub() Assert.Equal("Invalid data file", Open_Log({"2025-02-01,A,1"}))))
+        Assert.Equal("", Open_Log({"2025-02-01 00:00:00,A,1", "2025-02-01 01:00:00,A,2"}))
         Chart.Text_LogFileName.Text = IO.Path.Combine(Folder, "missing.csv")
         Assert.Equal("The log file not found", Chart.Refresh_Chart(, True))
     End Sub
