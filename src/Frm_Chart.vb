@@ -1471,14 +1471,13 @@ Public Class Frm_Chart
                     ' Changing the loop counter inside a VB For loop takes effect, so together
                     ' with Next this skips the peak just compared.
                     i += 1  'Go to the next one
-                    If i = Source_HighestPeaks.Count - 2 Then New_HighestPeaks.Add(Source_HighestPeaks(i + 1))
                 Else                                        'Higher peak is the next one, which the next comparison takes
-                    If i = Source_HighestPeaks.Count - 2 Then New_HighestPeaks.Add(Source_HighestPeaks(i + 1))
                 End If
             Else
                 New_HighestPeaks.Add(Source_HighestPeaks(i))
-                If i = Source_HighestPeaks.Count - 2 Then New_HighestPeaks.Add(Source_HighestPeaks(i + 1))
             End If
+            ' The last one, when no comparison is left to take it.
+            If i = Source_HighestPeaks.Count - 2 Then New_HighestPeaks.Add(Source_HighestPeaks(i + 1))
         Next
         If Source_LowestPeaks.Count = 1 Then New_LowestPeaks.Add(Source_LowestPeaks(0))
         For i = 0 To Source_LowestPeaks.Count - 2
@@ -1486,14 +1485,13 @@ Public Class Frm_Chart
                 If Source_LowestPeaks(i).DataValue < Source_LowestPeaks(i + 1).DataValue Then    'Found a lower trough
                     New_LowestPeaks.Add(Source_LowestPeaks(i))
                     i += 1  'Go to the next one
-                    If i = Source_LowestPeaks.Count - 2 Then New_LowestPeaks.Add(Source_LowestPeaks(i + 1))
                 Else                                        'Lower trough is the next one, which the next comparison takes
-                    If i = Source_LowestPeaks.Count - 2 Then New_LowestPeaks.Add(Source_LowestPeaks(i + 1))
                 End If
             Else
                 New_LowestPeaks.Add(Source_LowestPeaks(i))
-                If i = Source_LowestPeaks.Count - 2 Then New_LowestPeaks.Add(Source_LowestPeaks(i + 1))
             End If
+            ' The last one, when no comparison is left to take it.
+            If i = Source_LowestPeaks.Count - 2 Then New_LowestPeaks.Add(Source_LowestPeaks(i + 1))
         Next
     End Sub
 
