@@ -83,7 +83,7 @@ Public Class Frm_Tools
         Me.Hide()
     End Sub
 
-    Private Sub Frm_Process_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Frm_Tools_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Combo_ExportData_FileFormat.Text = "txt"
         Combo_TimeWindowAveragingDay.Text = " 7 days"
 
@@ -238,7 +238,7 @@ Public Class Frm_Tools
         End With
     End Sub
 
-    Private Sub Check_ConfineDate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check_ConfineExportDate.CheckedChanged
+    Private Sub Check_ConfineExportDate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check_ConfineExportDate.CheckedChanged
 
         Date_ExportDate1.Enabled = Check_ConfineExportDate.Checked
         Date_ExportDate2.Enabled = Check_ConfineExportDate.Checked
@@ -1442,7 +1442,7 @@ ByVal BeginDate As Date, ByVal EndDate As Date) As List(Of DailyMonthlyStatsForm
         End If
 
     End Sub
-    Private Sub Cmd_Save_Stat_CSV_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Cmd_Save_Stat_TXTzip.Click
+    Private Sub Cmd_Save_Stat_TXTzip_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Cmd_Save_Stat_TXTzip.Click
         ' Static keeps the last folder for the life of the form, which is hidden rather than
         ' closed.
         Static LastPath As String = ""
