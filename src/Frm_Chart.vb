@@ -160,7 +160,7 @@ Public Class Frm_Chart
     Public Sub SelectAndDrawChart(Optional ByVal IsCollectAllChartData As Boolean = False, Optional ByVal IsKeepAxes As Boolean = False)
 
         ' Used as a count of points, both for the whole series and for each single day.
-        Dim MinimumNumDayForPeakSearch As Integer = 14   ' The minimum number of data points for searching a peak
+        Dim MinimumNumPointsForPeakSearch As Integer = 14   ' The minimum number of data points for searching a peak
 
         ' Clearing matters for the lists a view does not rebuild, such as Chart_CurrentData2,
         ' which must stay empty for single-series views so Copy Data writes one dataset.
@@ -255,8 +255,8 @@ Public Class Frm_Chart
         End If
 
         '======= Find the peaks of each day ====
-        Dim MyPeakHighest As List(Of ChartData) = Find_DailyPeaks_Highest(Chart_Deviation_Filtered, MinimumNumDayForPeakSearch)
-        Dim MyPeakLowest As List(Of ChartData) = Find_DailyPeaks_Lowest(Chart_Deviation_Filtered, MinimumNumDayForPeakSearch)
+        Dim MyPeakHighest As List(Of ChartData) = Find_DailyPeaks_Highest(Chart_Deviation_Filtered, MinimumNumPointsForPeakSearch)
+        Dim MyPeakLowest As List(Of ChartData) = Find_DailyPeaks_Lowest(Chart_Deviation_Filtered, MinimumNumPointsForPeakSearch)
         Remove_DuplicateHighestLowestPeaks(MyPeakHighest, MyPeakLowest, Chart_Deviation_PeakValue, Chart_Deviation_TroughValue, 10)
 
         '======= Get time (hr) of the peaks and the troughs =====
@@ -304,7 +304,7 @@ Public Class Frm_Chart
         End If
 
         '======= Find the peaks of each day ====
-        Dim MyAbsPeakHighest As List(Of ChartData) = Find_DailyPeaks_Highest(Chart_AbsDeviation_Filtered, MinimumNumDayForPeakSearch)
+        Dim MyAbsPeakHighest As List(Of ChartData) = Find_DailyPeaks_Highest(Chart_AbsDeviation_Filtered, MinimumNumPointsForPeakSearch)
 
         '======= Plot the charts =======
         If Not IsCollectAllChartData Then
@@ -337,7 +337,7 @@ Public Class Frm_Chart
         ' same count is also the least number of points a single day needs.
         If Source_ListChartData.Count < Minimum_DataCount Then Return New List(Of ChartData)
 
-        Dim MyDataCount As Integer
+        Dim MyDayOfMonth As Integer
         Dim MyPeakPointValue As Single
         Dim MyPeakPointValueMinIndex As Single
         Dim MyPeakPointValueMaxIndex As Single
@@ -352,10 +352,10 @@ Public Class Frm_Chart
         ' of month. Two runs from different months with the same day number merge when they sit
         ' next to each other in the list.
         Do
-            MyDataCount = Source_ListChartData(IndexStart).DatePoint.Day             'Retrieve the new time 
+            MyDayOfMonth = Source_ListChartData(IndexStart).DatePoint.Day            'Retrieve the day of the month
             IndexEnd = Source_ListChartData.Count - 1                                'Retrieve the ending datapoint of that day
             For i = IndexStart + 1 To Source_ListChartData.Count - 1
-                If MyDataCount <> Source_ListChartData(i).DatePoint.Day Then
+                If MyDayOfMonth <> Source_ListChartData(i).DatePoint.Day Then
                     IndexEnd = i - 1
                     Exit For
                 End If
@@ -430,7 +430,7 @@ Public Class Frm_Chart
     Public Function Find_DailyPeaks_Lowest(ByRef Source_ListChartData As List(Of ChartData), ByVal Minimum_DataCount As Integer) As List(Of ChartData)
         If Source_ListChartData.Count < Minimum_DataCount Then Return New List(Of ChartData)
 
-        Dim MyDataCount As Integer
+        Dim MyDayOfMonth As Integer
         Dim MyPeakPointValue As Single
         Dim MyPeakPointValueMinIndex As Single
         Dim MyPeakPointValueMaxIndex As Single
@@ -442,10 +442,10 @@ Public Class Frm_Chart
         '======= Find the peaks of each day ====
         IndexStart = 0
         Do
-            MyDataCount = Source_ListChartData(IndexStart).DatePoint.Day             'Retrieve the new time 
+            MyDayOfMonth = Source_ListChartData(IndexStart).DatePoint.Day            'Retrieve the day of the month
             IndexEnd = Source_ListChartData.Count - 1                                'Retrieve the ending datapoint of that day
             For i = IndexStart + 1 To Source_ListChartData.Count - 1
-                If MyDataCount <> Source_ListChartData(i).DatePoint.Day Then
+                If MyDayOfMonth <> Source_ListChartData(i).DatePoint.Day Then
                     IndexEnd = i - 1
                     Exit For
                 End If
