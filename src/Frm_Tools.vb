@@ -255,7 +255,7 @@ Public Class Frm_Tools
         Dim StatsStructure As New StatsFormat
         Dim A() As Single
         Dim n As Long, Mean, Stdev, Min, Max, MedianAD As Double
-        Dim SumAbsDiff_3rd, SumAbsDiff_4th As Double
+        Dim SumDiff_3rd, SumDiff_4th As Double
         Dim PercentQ1, PercentQ2, PercentQ3, Skewness, Kurtosis, RMS As Double
         Dim SortedNumberArray() As Double
         Dim CV As Double
@@ -322,11 +322,11 @@ Public Class Frm_Tools
             ' A constant series has a standard deviation of 0. Skewness and kurtosis are then left
             ' blank, with 0 in AllValues, rather than computed.
             If Stdev > 0 Then
-                SumAbsDiff_3rd = MyMath.Compute_SumAbsDiff_3rd(NumberArray, XBar)
-                SumAbsDiff_4th = MyMath.Compute_SumAbsDiff_4th(NumberArray, XBar)
+                SumDiff_3rd = MyMath.Compute_SumDiff_3rd(NumberArray, XBar)
+                SumDiff_4th = MyMath.Compute_SumDiff_4th(NumberArray, XBar)
 
-                Skewness = MyMath.Compute_Skewness(n, Stdev, SumAbsDiff_3rd)
-                Kurtosis = MyMath.Compute_Kurtosis(n, Stdev, SumAbsDiff_4th)
+                Skewness = MyMath.Compute_Skewness(n, Stdev, SumDiff_3rd)
+                Kurtosis = MyMath.Compute_Kurtosis(n, Stdev, SumDiff_4th)
 
                 ' NaN from either routine is shown as blank and leaves its AllValues slot at 0.
                 If Double.IsNaN(Skewness) Then

@@ -124,40 +124,40 @@ Public Class MathLib
         Return RMS
     End Function
 
-    Public Function Compute_SumAbsDiff_3rd(ByRef NumberArray() As Double, Mean As Double) As Double
+    Public Function Compute_SumDiff_3rd(ByRef NumberArray() As Double, Mean As Double) As Double
         Dim result As Double = 0.0
         ' An empty array has upper bound -1, so the loop is skipped and 0 is returned. Terms keep
         ' their sign, so deviations above and below Mean cancel.
-        Dim MaxCount As Integer = NumberArray.GetUpperBound(0)
+        Dim MaxIndex As Integer = NumberArray.GetUpperBound(0)
         Dim SrcValue As Double
-        For ith = 0 To MaxCount
+        For ith = 0 To MaxIndex
             SrcValue = NumberArray(ith) - Mean
             result += SrcValue ^ 3
         Next
         Return result
     End Function
 
-    Public Function Compute_SumAbsDiff_4th(ByRef NumberArray() As Double, Mean As Double) As Double
+    Public Function Compute_SumDiff_4th(ByRef NumberArray() As Double, Mean As Double) As Double
         Dim result As Double = 0.0
         ' Even powers make every term non-negative. An empty array returns 0.
-        Dim MaxCount As Integer = NumberArray.GetUpperBound(0)
+        Dim MaxIndex As Integer = NumberArray.GetUpperBound(0)
         Dim SrcValue As Double
-        For ith = 0 To MaxCount
+        For ith = 0 To MaxIndex
             SrcValue = NumberArray(ith) - Mean
             result += SrcValue ^ 4
         Next
         Return result
     End Function
 
-    Public Function Compute_Skewness(N As Long, Stdev As Double, Stat_SumAbsDiff_3rd As Double) As Double
-        Dim Skewness_Numerator_3rd = Stat_SumAbsDiff_3rd / (Stdev ^ 3)
+    Public Function Compute_Skewness(N As Long, Stdev As Double, Stat_SumDiff_3rd As Double) As Double
+        Dim Skewness_Numerator_3rd = Stat_SumDiff_3rd / (Stdev ^ 3)
         ' Expects the sample deviation from Compute_Stdev. N below 3 makes the denominator zero.
         Dim Skewness = (N / ((N - 1) * (N - 2))) * Skewness_Numerator_3rd
         Return Skewness
     End Function
 
-    Public Function Compute_Kurtosis(N As Long, Stdev As Double, Stat_SumAbsDiff_4th As Double) As Double
-        Dim Kurtosis_Numerator_4th = Stat_SumAbsDiff_4th / (Stdev ^ 4)
+    Public Function Compute_Kurtosis(N As Long, Stdev As Double, Stat_SumDiff_4th As Double) As Double
+        Dim Kurtosis_Numerator_4th = Stat_SumDiff_4th / (Stdev ^ 4)
         ' Sample excess kurtosis. N below 4 makes a denominator zero.
         Dim kurtosis = ((N * (N + 1)) / ((N - 1) * (N - 2) * (N - 3))) * Kurtosis_Numerator_4th - (3 * ((N - 1) ^ 2) / ((N - 2) * (N - 3)))
         Return kurtosis
