@@ -1279,7 +1279,7 @@ Public Class Frm_Chart
         MsgBox("Raw data copied To clipboard", vbInformation, "Copy")
     End Sub
 
-    Public Function Get_ChartData_ForSave(ByRef Source_ChartData As List(Of ChartData), ByVal DelimitChart As String, ByVal IsConfineDate As Boolean, ByVal Date1 As Date, ByVal Date2 As Date) As String
+    Public Function Get_ChartData_ForSave(ByRef Source_ChartData As List(Of ChartData), ByVal DelimitChar As String, ByVal IsConfineDate As Boolean, ByVal Date1 As Date, ByVal Date2 As Date) As String
         Dim MyBuffer As New Text.StringBuilder
         '=== First column is date time string
         '=== Second column is data value string
@@ -1292,7 +1292,7 @@ Public Class Frm_Chart
                     Continue For
                 End If
             End If
-            MyBuffer.Append(Source_ChartData(j).DateString & DelimitChart & Source_ChartData(j).DataString & vbNewLine)
+            MyBuffer.Append(Source_ChartData(j).DateString & DelimitChar & Source_ChartData(j).DataString & vbNewLine)
         Next
         Return MyBuffer.ToString
     End Function
@@ -1325,9 +1325,9 @@ Public Class Frm_Chart
     ''' six columns. Row k holds the k-th kept point of each list, not points of the same time, and
     ''' cells past the end of the shorter list are empty.
     ''' </summary>
-    Public Function Get_ChartData_Double_ForCopy(ByRef Source_ChartData1 As List(Of ChartData), ByRef Source_ChartData2 As List(Of ChartData), ByVal DelimitChart As String, ByVal IsConfineDate As Boolean, ByVal Date1 As Date, ByVal Date2 As Date) As String
+    Public Function Get_ChartData_Double_ForCopy(ByRef Source_ChartData1 As List(Of ChartData), ByRef Source_ChartData2 As List(Of ChartData), ByVal DelimitChar As String, ByVal IsConfineDate As Boolean, ByVal Date1 As Date, ByVal Date2 As Date) As String
         If Source_ChartData2.Count = 0 Then
-            Return Get_ChartData_ForCopy(Source_ChartData1, DelimitChart, IsConfineDate, Date1, Date2)
+            Return Get_ChartData_ForCopy(Source_ChartData1, DelimitChar, IsConfineDate, Date1, Date2)
         End If
 
         'Find the true maximum number of data points from both datasets
@@ -1372,11 +1372,11 @@ Public Class Frm_Chart
 
 
         Dim MyBuffer As New Text.StringBuilder
-        MyBuffer.Append("[1] Date" & DelimitChart & "[1] Time (day)" & DelimitChart & "[1] Value" & DelimitChart & "[2] Date" & DelimitChart & "[2] Time (day)" & DelimitChart & "[2] Value" & DelimitChart & vbNewLine)
+        MyBuffer.Append("[1] Date" & DelimitChar & "[1] Time (day)" & DelimitChar & "[1] Value" & DelimitChar & "[2] Date" & DelimitChar & "[2] Time (day)" & DelimitChar & "[2] Value" & DelimitChar & vbNewLine)
 
         '=== Add data to the body of the text ===============================================
         For j = 0 To MaxRow
-            MyBuffer.Append(temp_newarray(j, 0) & DelimitChart & temp_newarray(j, 1) & DelimitChart & temp_newarray(j, 2) & DelimitChart & temp_newarray(j, 3) & DelimitChart & temp_newarray(j, 4) & DelimitChart & temp_newarray(j, 5) & vbNewLine)
+            MyBuffer.Append(temp_newarray(j, 0) & DelimitChar & temp_newarray(j, 1) & DelimitChar & temp_newarray(j, 2) & DelimitChar & temp_newarray(j, 3) & DelimitChar & temp_newarray(j, 4) & DelimitChar & temp_newarray(j, 5) & vbNewLine)
         Next
 
         Return MyBuffer.ToString
