@@ -679,23 +679,23 @@ Public Class Frm_Tools
                 Line.Filename = MyFileLocal.Get_OnlyFileName_From_FullFileName(SourceFiles(FileCount))
                 ' Variable is the name up to the first underscore, and Feature is the rest up to
                 ' the extension dot, matching the export naming of prefix, variable, "_", feature.
-                ' For "P1_Raw.txt", tempLoc1 is 3, tempLoc2 is 7, and Mid(name, 4, 3) gives "Raw".
-                ' Any filename prefix becomes part of Variable.
-                Dim tempLoc1 As Integer = InStr(Line.Filename, "_", CompareMethod.Text)
-                Dim tempLoc2 As Integer = MyFileLocal.Get_FilenameWithoutExtension_From_ShortFileName(Line.Filename).Length + 1
-                If tempLoc1 = -1 OrElse tempLoc2 = -1 Then
+                ' For "P1_Raw.txt", UnderscoreLoc is 3, ExtensionDotLoc is 7, and Mid(name, 4, 3) gives
+                ' "Raw". Any filename prefix becomes part of Variable.
+                Dim UnderscoreLoc As Integer = InStr(Line.Filename, "_", CompareMethod.Text)
+                Dim ExtensionDotLoc As Integer = MyFileLocal.Get_FilenameWithoutExtension_From_ShortFileName(Line.Filename).Length + 1
+                If UnderscoreLoc = -1 OrElse ExtensionDotLoc = -1 Then
                     Line.Variable = "NA"
                     Line.Feature = "NA"
                 Else
                     ' InStr returns 0 when the name has no underscore; such a file stops the whole
                     ' computation.
-                    If tempLoc1 = 0 Then
+                    If UnderscoreLoc = 0 Then
                         MsgBox("Computing has been aborted" & vbCrLf & vbCrLf & "Wrong file: " & SourceFiles(FileCount), MsgBoxStyle.Critical, "Error")
                         ToolStrip_Status.Text = "Computing has been aborted"
                         Return Nothing
                     End If
-                    Line.Variable = Strings.Left(Line.Filename, tempLoc1 - 1)
-                    Line.Feature = Mid(Line.Filename, tempLoc1 + 1, tempLoc2 - tempLoc1 - 1)
+                    Line.Variable = Strings.Left(Line.Filename, UnderscoreLoc - 1)
+                    Line.Feature = Mid(Line.Filename, UnderscoreLoc + 1, ExtensionDotLoc - UnderscoreLoc - 1)
                 End If
 
                 Dim SingleStat As StatsFormat = Compute_Stats_Core(NumberArray)
@@ -1243,7 +1243,7 @@ ByVal BeginDate As Date, ByVal EndDate As Date) As List(Of DailyMonthlyStatsForm
         Dim SourceFilesFullFileName As String() = FileDDBox_DailyStats.Get_FullPathFileNames
         Dim FileCountUpperIndex As Integer = SourceFilesFullFileName.GetUpperBound(0)
         Dim SingleFilesUpperIndex As Integer
-        Dim SourceFullFileName As String
+        Dim SourceFileName As String
         Dim temp2dCell As String()()
 
         ToolStrip_Status.Text = "Source text files: total " + SourceFilesFullFileName.Count.ToString.Trim() + " files"
@@ -1375,23 +1375,23 @@ ByVal BeginDate As Date, ByVal EndDate As Date) As List(Of DailyMonthlyStatsForm
                         NumberArray = NumberLists(i).ToArray
                     End If
                     OutTable_WorkSheet.RowCount += 1
-                    SourceFullFileName = MyFileLocal.Get_OnlyFileName_From_FullFileName(SourceFilesFullFileName(k))
-                    OutTable_WorkSheet.Item(OutTable_WorkSheet.RowCount - 1, 0) = SourceFullFileName
+                    SourceFileName = MyFileLocal.Get_OnlyFileName_From_FullFileName(SourceFilesFullFileName(k))
+                    OutTable_WorkSheet.Item(OutTable_WorkSheet.RowCount - 1, 0) = SourceFileName
 
-                    Dim tempLoc1 As Integer = InStr(SourceFullFileName, "_", CompareMethod.Text)
-                    Dim tempLoc2 As Integer = MyFileLocal.Get_FilenameWithoutExtension_From_ShortFileName(SourceFullFileName).Length + 1
-                    If tempLoc1 = -1 OrElse tempLoc2 = -1 Then
+                    Dim UnderscoreLoc As Integer = InStr(SourceFileName, "_", CompareMethod.Text)
+                    Dim ExtensionDotLoc As Integer = MyFileLocal.Get_FilenameWithoutExtension_From_ShortFileName(SourceFileName).Length + 1
+                    If UnderscoreLoc = -1 OrElse ExtensionDotLoc = -1 Then
                         OutTable_WorkSheet.Item(OutTable_WorkSheet.RowCount - 1, 1) = "NA"
                         OutTable_WorkSheet.Item(OutTable_WorkSheet.RowCount - 1, 2) = "NA"
                     Else
-                        If tempLoc1 = 0 Then
+                        If UnderscoreLoc = 0 Then
                             MsgBox("Computing has been aborted" & vbCrLf & vbCrLf & "Wrong file: " & SourceFilesFullFileName(k), MsgBoxStyle.Critical, "Error")
                             ToolStrip_Status.Text = "Computing has been aborted"
                             .ResumeUIUpdates()
                             Exit Sub
                         End If
-                        OutTable_WorkSheet.Item(OutTable_WorkSheet.RowCount - 1, 1) = Strings.Left(SourceFullFileName, tempLoc1 - 1)
-                        OutTable_WorkSheet.Item(OutTable_WorkSheet.RowCount - 1, 2) = Mid(SourceFullFileName, tempLoc1 + 1, tempLoc2 - tempLoc1 - 1)
+                        OutTable_WorkSheet.Item(OutTable_WorkSheet.RowCount - 1, 1) = Strings.Left(SourceFileName, UnderscoreLoc - 1)
+                        OutTable_WorkSheet.Item(OutTable_WorkSheet.RowCount - 1, 2) = Mid(SourceFileName, UnderscoreLoc + 1, ExtensionDotLoc - UnderscoreLoc - 1)
                     End If
 
                     StatsStructure = Compute_Stats_Core(NumberArray)
