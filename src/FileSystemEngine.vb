@@ -31,9 +31,6 @@ Public Class FileSystemEngine
         Dim AllFilesArr() As String
         ' Lists only the top level of the folder. An empty folder gives a zero-length array.
         AllFilesArr = System.IO.Directory.GetFiles(FullPathFolderName)
-        For ix As Integer = 0 To AllFilesArr.GetUpperBound(0)
-            AllFilesArr(ix) = AllFilesArr(ix)
-        Next
         Return AllFilesArr
     End Function
     Public Function Get_OnlyFileName_From_FullFileName(ByVal FullFileName As String) As String

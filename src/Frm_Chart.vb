@@ -1202,13 +1202,11 @@ Public Class Frm_Chart
 
     Public Sub Combo_Variables_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Combo_Variables.SelectedIndexChanged
 
-        Static LastSelectedVariableIndex As Integer = Combo_Variables.SelectedIndex
         ' Ignores selection changes made while a refresh rebuilds the list; in batch mode it still
         ' records LastVariable.
         If DoNotUpdate AndAlso Not IsBatchProcessing Then
             Exit Sub
         End If
-        LastSelectedVariableIndex = Combo_Variables.SelectedIndex
         ' Stored before the refresh so the reselect step in Refresh_Chart keeps this choice.
         LastVariable = Combo_Variables.Text
         Refresh_Chart()
@@ -1532,8 +1530,7 @@ Public Class Frm_Chart
             Return "Warning : Chart data is empty"
         Else
             Try
-                Dim ReturnMsg As String = MyArchive.SaveStringToFile(SaveText, DestFilename, isShowProgressWindow)
-                Return ReturnMsg
+                Return MyArchive.SaveStringToFile(SaveText, DestFilename, isShowProgressWindow)
             Catch ex As Exception
                 Return ex.Message
             End Try
@@ -1601,10 +1598,6 @@ Public Class Frm_Chart
         Dim ChartTitle As String
         If Combo_Variables.Items.Count > 0 Then
             If Chart_CurrentData1.Count > 0 Then
-                'Find the time period of the chart for the title by using the chart data
-                Dim MyXmin As DateTime = DateTime.FromOADate(Source_Plot_Chart.Plot.GetAxisLimits.XMin)
-                Dim MyXmax As DateTime = DateTime.FromOADate(Source_Plot_Chart.Plot.GetAxisLimits.XMax)
-                Dim MyDuration As Integer = DateDiff(DateInterval.Day, MyXmin, MyXmax, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
                 ChartTitle = "[" & VariableName & "]"
             Else
                 ChartTitle = "Empty"

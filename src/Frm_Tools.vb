@@ -254,7 +254,7 @@ Public Class Frm_Tools
 
         Dim StatsStructure As New StatsFormat
         Dim A() As Single
-        Dim n As Long, Mean, Stdev, Min, Max, MedianAD As Double
+        Dim n As Long, Stdev, Min, Max As Double
         Dim SumDiff_3rd, SumDiff_4th As Double
         Dim PercentQ1, PercentQ2, PercentQ3, Skewness, Kurtosis, RMS As Double
         Dim SortedNumberArray() As Double
@@ -799,7 +799,7 @@ ByVal BeginDate As Date, ByVal EndDate As Date) As List(Of DailyMonthlyStatsForm
         If IsAnalyzeEveryDay = False Then
             ' Generate the index dictionary for time
             Dim CurrentDateValue As Date
-            Dim DayDiff As New Integer
+            Dim DayDiff As Integer
             Dim LatestIndex As Integer
 
             DayDiff = DateDiff(DateInterval.Day, BeginDate, EndDate)

@@ -96,7 +96,6 @@ Public Class TextLib
         Dim LongStr As String = MyArchive.ReadAllText_From_File(Par_Filename, IsShowProgressWindow)
         If LongStr Is Nothing Then Return Nothing 'Read file error from MyArchive.ReadAllText_From_File
 
-        Dim fileType = MyFile.Get_FileExtension_From_FullFileName(Par_Filename).ToLower
         Dim DelimitChar As String
         Dim Matrix As String()()
 
