@@ -87,10 +87,10 @@ Public Class Frm_Tools
         Combo_ExportData_FileFormat.Text = "txt"
         Combo_TimeWindowAveragingDay.Text = " 7 days"
 
-        Grid_DailyStats.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right Or AnchorStyles.Bottom
-        ListView_ExportDataErrors.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right Or AnchorStyles.Bottom
-        ListView_ExportDataErrors.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Bottom
-        FileDDBox_DailyStats.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Bottom
+        Grid_DailyStats.Anchor = AnchorStyle_AllDirection
+        ListView_ExportDataErrors.Anchor = AnchorStyle_AllDirection
+        ListView_ExportDataErrors.Anchor = AnchorStyle_TopBottomLeft
+        FileDDBox_DailyStats.Anchor = AnchorStyle_TopBottomLeft
 
     End Sub
 
@@ -944,7 +944,7 @@ ByVal BeginDate As Date, ByVal EndDate As Date) As List(Of DailyMonthlyStatsForm
                 End If
             Next
 
-            For i = 0 To 12
+            For i = 0 To ComputeStats_AllValues_UpperIndex
                 If SingleAllValuesCounts(i) > 0 Then
                     SingleAllValuesAverage(i) = SingleAllValuesSum(i) / SingleAllValuesCounts(i)
                 End If
@@ -1449,7 +1449,7 @@ ByVal BeginDate As Date, ByVal EndDate As Date) As List(Of DailyMonthlyStatsForm
 
         ' Cell (0, 18) gets the "RMS" header on the first compute, so Nothing there means nothing
         ' has been computed yet.
-        If Grid_DailyStats.CurrentWorksheet.Item(0, 18) Is Nothing Then
+        If Grid_DailyStats.CurrentWorksheet.Item(0, ComputeStats_SheetColUpperIndex) Is Nothing Then
             MsgBox("Invalid or empty content", vbCritical, "Error")
             Exit Sub
         End If
