@@ -253,7 +253,7 @@ Public Class Frm_Tools
     Public Function Compute_Stats_Core(ByVal NumberArray() As Double) As StatsFormat
 
         Dim StatsStructure As New StatsFormat
-        Dim A() As Single
+        Dim AllValues() As Single
         Dim n As Long, Stdev, Min, Max As Double
         Dim SumDiff_3rd, SumDiff_4th As Double
         Dim PercentQ1, PercentQ2, PercentQ3, Skewness, Kurtosis, RMS As Double
@@ -261,14 +261,14 @@ Public Class Frm_Tools
         Dim CV As Double
 
         '------------------------------ Analyze for basic statistic
-        ReDim A(ComputeStats_AllValues_UpperIndex)
+        ReDim AllValues(ComputeStats_AllValues_UpperIndex)
 
         ' Strings left Nothing compare equal to "" in Visual Basic, so callers testing <> "" treat
         ' this case as blank.
         If NumberArray Is Nothing Then
             StatsStructure.n = "0"
-            A(0) = 0
-            StatsStructure.AllValues = A
+            AllValues(0) = 0
+            StatsStructure.AllValues = AllValues
             Return StatsStructure
         End If
 
@@ -286,17 +286,17 @@ Public Class Frm_Tools
         StatsStructure.Sum = ""
         StatsStructure.CV = ""
         StatsStructure.RMS = ""
-        A(0) = n
+        AllValues(0) = n
         ' Fewer than three values give only n and Mean; the other strings stay blank and their
         ' AllValues slots stay 0.
         If n > 2 Then
             Dim S As Double = NumberArray.Sum
             Dim XBar As Double = S / NumberArray.Count
             StatsStructure.Mean = Format$(XBar, "0.00000")
-            A(1) = XBar
+            AllValues(1) = XBar
             Stdev = MyMath.Compute_Stdev(NumberArray, XBar)
             StatsStructure.Stdev = Format$(Stdev, "0.00000")
-            A(2) = Stdev
+            AllValues(2) = Stdev
             SortedNumberArray = MyMath.SortNumberArray(NumberArray)
             Min = SortedNumberArray(0)
             ' Max is the last element of the sorted copy; the percentiles below also read this
@@ -304,8 +304,8 @@ Public Class Frm_Tools
             Max = SortedNumberArray(n - 1)
             StatsStructure.Min = Format$(Min, "0.00000")
             StatsStructure.Max = Format$(Max, "0.00000")
-            A(3) = Min
-            A(4) = Max
+            AllValues(3) = Min
+            AllValues(4) = Max
 
             PercentQ1 = MyMath.Compute_Percentile_From_SortedNumbers(SortedNumberArray, 0.25)
             PercentQ2 = MyMath.Compute_Percentile_From_SortedNumbers(SortedNumberArray, 0.5)  ' same as the median
@@ -315,9 +315,9 @@ Public Class Frm_Tools
             StatsStructure.PercentQ1 = Format$(PercentQ1, "0.00000")
             StatsStructure.PercentQ2 = Format$(PercentQ2, "0.00000")
             StatsStructure.PercentQ3 = Format$(PercentQ3, "0.00000")
-            A(5) = PercentQ1
-            A(6) = PercentQ2
-            A(7) = PercentQ3
+            AllValues(5) = PercentQ1
+            AllValues(6) = PercentQ2
+            AllValues(7) = PercentQ3
 
             ' A constant series has a standard deviation of 0. Skewness and kurtosis are then left
             ' blank, with 0 in AllValues, rather than computed.
@@ -333,62 +333,62 @@ Public Class Frm_Tools
                     StatsStructure.Skewness = ""
                 Else
                     StatsStructure.Skewness = Format$(Skewness, "0.00000")
-                    A(8) = Skewness
+                    AllValues(8) = Skewness
                 End If
                 If Double.IsNaN(Kurtosis) Then
                     StatsStructure.Kurtosis = ""
                 Else
                     StatsStructure.Kurtosis = Format$(Kurtosis, "0.00000")
-                    A(9) = Kurtosis
+                    AllValues(9) = Kurtosis
                 End If
             Else
                 StatsStructure.Skewness = ""
                 StatsStructure.Kurtosis = ""
-                A(8) = 0
-                A(9) = 0
+                AllValues(8) = 0
+                AllValues(9) = 0
             End If
 
             StatsStructure.Sum = Format$(S, "0.00000")
-            A(10) = S ' Sum
+            AllValues(10) = S ' Sum
 
             ' CV is Stdev divided by the mean, for example 2 / 8 = 0.25. A zero mean leaves it
             ' blank and AllValues(11) at 0.
             If XBar = 0 Then
                 StatsStructure.CV = ""
-                A(11) = CV
+                AllValues(11) = CV
             Else
                 CV = Stdev / XBar
                 If Double.IsNaN(CV) Then
                     StatsStructure.CV = ""
-                    A(11) = CV
+                    AllValues(11) = CV
                 Else
                     StatsStructure.CV = Format$(CV, "0.00000")
-                    A(11) = CV
+                    AllValues(11) = CV
                 End If
             End If
 
             RMS = MyMath.Compute_RMS(NumberArray)
             StatsStructure.RMS = Format$(RMS, "0.00000")
-            A(12) = RMS
+            AllValues(12) = RMS
         ElseIf n > 0 Then
             Dim S As Double = NumberArray.Sum
             Dim XBar As Double = S / NumberArray.Count
             StatsStructure.Mean = Format$(XBar, "0.00000")
-            A(1) = XBar
+            AllValues(1) = XBar
 
             StatsStructure.Skewness = ""
             StatsStructure.Kurtosis = ""
             StatsStructure.CV = ""
             StatsStructure.RMS = ""
-            A(8) = 0
-            A(9) = 0
-            A(11) = 0
-            A(12) = 0
+            AllValues(8) = 0
+            AllValues(9) = 0
+            AllValues(11) = 0
+            AllValues(12) = 0
 
         Else
         End If
 
-        StatsStructure.AllValues = A
+        StatsStructure.AllValues = AllValues
 
         Return StatsStructure
 
@@ -588,7 +588,7 @@ Public Class Frm_Tools
 
         Dim OutTable As New List(Of DailyMonthlyStatsFormat)
         Dim Line As DailyMonthlyStatsFormat
-        Dim A(ComputeStats_AllValues_UpperIndex) As Single
+        Dim AllValues(ComputeStats_AllValues_UpperIndex) As Single
         With Line
             .Filename = "File name"
             .Variable = "Variable"
@@ -609,7 +609,7 @@ Public Class Frm_Tools
             .Sum = "Sum"
             .CV = "CV"
             .RMS = "RMS"
-            .AllValues = A
+            .AllValues = AllValues
         End With
         ' Row 0 is the header. Compute_DailyStatsAveraged_InTable copies it as is and starts its
         ' file blocks at row 1.
